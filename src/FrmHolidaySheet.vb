@@ -227,7 +227,9 @@ Public Class FrmHolidaySheet
 
         _lastYear = CInt(nudYear.Value)
 
-        ApplyYearFilter()
+        ' A rebind, not only a new filter: under Mono the grid keeps the empty view of year 0 from
+        ' the first ReloadAllYears until it is bound again.
+        ReloadAllYears()
     End Sub
 
     ''' <summary>
@@ -422,7 +424,7 @@ Public Class FrmHolidaySheet
             newTable.Columns.Add("Name", GetType(String))
 
             ' 2) Fill it from the store
-            For Each year In _store.GetAllYears()
+            For Each year As Integer In _store.GetAllYears()
                 Dim list = _store.GetEntriesForYear(year)
                 For Each e In list
                     Dim d As Date

@@ -90,9 +90,9 @@ Public Class MainForm
 
         Dim disableByName = Sub(itemName As String)
                                 If MainMenuStrip IsNot Nothing AndAlso Not String.IsNullOrEmpty(itemName) Then
-                                    ' Find with True searches submenus too, not only top-level
-                                    ' items.
-                                    For Each obj As ToolStripItem In MainMenuStrip.Items.Find(itemName, True)
+                                    ' FindMenuItemByName searches submenus too, not only top-level
+                                    ' items; Mono's Items.Find(itemName, True) does not.
+                                    For Each obj As ToolStripItem In {FindMenuItemByName(MainMenuStrip, itemName)}
                                         Dim mi = TryCast(obj, ToolStripMenuItem)
                                         If mi IsNot Nothing Then mi.Enabled = False
                                     Next

@@ -1,0 +1,31 @@
+''' <summary>
+''' Jobs of the main window, through the real MainForm under Xvfb.
+''' </summary>
+Public Class MainFormTests
+    Private Const LongDate As String = "dddd, MMMM d, yyyy"
+
+    <Fact>
+    Sub OpensWithTheDefaultCalculationAndDemoTitle()
+        Using f = OpenMainForm()
+            Dim expected = Date.Today.AddDays(20)
+            If expected.DayOfWeek = DayOfWeek.Saturday Then expected = expected.AddDays(2)
+            If expected.DayOfWeek = DayOfWeek.Sunday Then expected = expected.AddDays(1)
+            Assert.Equal(expected.ToString(LongDate), f.lblEndValue.Text)
+            Assert.Equal(expected, f.CalViewEnd.TargetDate)
+            Assert.Equal(Date.Today, f.CalViewStart.TargetDate)
+            Assert.Contains("Demo: 30 day(s) remaining", f.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Sub CountsFromTheChosenBaseDateAndBackFromToday()
+        Using f = OpenMainForm()
+            SetBaseDate(f, New Date(2025, 3, 3))
+            Assert.Equal("Monday, March 3, 2025", f.lblStartValue.Text)
+            ' 20 days from Monday 3 March is Sunday 23 March, rolled forward to Monday.
+            Assert.Equal("Monday, March 24, 2025", f.lblEndValue.Text)
+            f.rdoUseToday.Checked = True
+            Assert.Equal(Date.Today.ToString(LongDate), f.lblStartValue.Text)
+        End Using
+    End Sub
+End Class
