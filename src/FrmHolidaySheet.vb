@@ -505,7 +505,7 @@ Public Class FrmHolidaySheet
     ''' Cancelling keeps the user in the Date cell until it parses and falls in the selected year. A
     ''' blank date passes.
     ''' </summary>
-    Private Sub dgv_CellValidating(sender As Object, e As DataGridViewCellValidatingEventArgs)
+    Private Sub dgv_CellValidating(sender As Object, e As DataGridViewCellValidatingEventArgs) Handles dgv.CellValidating
         If _loading OrElse dgv.Rows(e.RowIndex).IsNewRow Then Exit Sub
         Dim colName = dgv.Columns(e.ColumnIndex).Name
         Dim val As String = If(e.FormattedValue Is Nothing, "", e.FormattedValue.ToString().Trim())
@@ -564,7 +564,7 @@ Public Class FrmHolidaySheet
     ''' Colors a row when its date fails to parse or lies outside the selected year, or when its
     ''' name is blank. Rows with date and name both blank are left uncolored.
     ''' </summary>
-    Private Sub dgv_RowPrePaint(sender As Object, e As DataGridViewRowPrePaintEventArgs)
+    Private Sub dgv_RowPrePaint(sender As Object, e As DataGridViewRowPrePaintEventArgs) Handles dgv.RowPrePaint
         Dim row = dgv.Rows(e.RowIndex)
 
         If row.IsNewRow Then

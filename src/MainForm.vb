@@ -940,6 +940,7 @@ Public Class MainForm
             Dim isCourtDays As Boolean = (CurrentDayMode() = DayCountMode.CourtDays)
             Dim dir As Integer = If(rdoDirBackward.Checked, -1, +1)
             Dim includeStart As Boolean = chkIncludeStart.Checked
+            dlg.AnchorDate = baseDate
             dlg.ShowFor(baseDate, _cal, policy, finalDate, isCourtDays, dir, includeStart)
             dlg.ShowDialog(Me)
         End Using
@@ -1013,7 +1014,16 @@ Public Class MainForm
         My.MySettings.Default.Pref_UseStartDay = chkIncludeStart.Checked
         My.MySettings.Default.HasSavedPrefs = True
         My.MySettings.Default.Save()
+        _dirty = False
         stsInfo.Text = "Settings have been saved as defaults."
+    End Sub
+    ''' <summary>
+    ''' Marks the settings that mnuSaveAsDefaults_Click saves as changed, once Load has finished.
+    ''' </summary>
+    Private Sub SavedSetting_Changed(sender As Object, e As EventArgs) Handles rdoDays.CheckedChanged, rdoWeeks.CheckedChanged, rdoMonths.CheckedChanged, rdoYears.CheckedChanged,
+            nudValue.ValueChanged, rdoCalendarDays.CheckedChanged, rdoCourtDays.CheckedChanged, rdoForward.CheckedChanged, rdoBackward.CheckedChanged, rdoNone.CheckedChanged,
+            rdoDirForward.CheckedChanged, rdoDirBackward.CheckedChanged, rdoUseToday.CheckedChanged, rdoUseCustom.CheckedChanged, chkIncludeStart.CheckedChanged
+        If _ready Then _dirty = True
     End Sub
     Private Sub btnPrevious_Click(sender As Object, e As EventArgs) Handles btnPrevious.Click
         ' Only the result view navigates; the start view stays on the base date's month.

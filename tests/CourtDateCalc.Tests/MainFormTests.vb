@@ -28,4 +28,20 @@ Public Class MainFormTests
             Assert.Equal(Date.Today.ToString(LongDate), f.lblStartValue.Text)
         End Using
     End Sub
+
+    <Fact>
+    Sub ChangedSettingsAskToBeSavedOnExitAndComeBackAtTheNextStart()
+        Dim f = OpenMainForm()
+        ' Load itself changes nothing, so an untouched window closes without asking.
+        Assert.Empty(AnswerDialogs(Sub() f.btnClose.PerformClick()))
+        Assert.True(f.IsDisposed)
+        f = ShowMainForm()
+        f.rdoWeeks.Checked = True
+        Dim seen = AnswerDialogs(Sub() f.btnClose.PerformClick(), Answer(DialogResult.Yes))
+        Assert.Contains("You have modified your calendar date settings", seen.Single())
+        Assert.True(f.IsDisposed)
+        Using g = ShowMainForm()
+            Assert.True(g.rdoWeeks.Checked)
+        End Using
+    End Sub
 End Class
