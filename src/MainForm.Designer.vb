@@ -58,6 +58,7 @@ Partial Class MainForm
         Me.CalendarDaysColorToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.CourtDaysColorToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.HolidaysToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPrintSummary = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuManageHolidays = New System.Windows.Forms.ToolStripMenuItem()
         Me.RegisterToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.EnterRegistrationCodeToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -442,7 +443,7 @@ Partial Class MainForm
         'frmMainFormMenu
         '
         Me.frmMainFormMenu.ImageScalingSize = New System.Drawing.Size(24, 24)
-        Me.frmMainFormMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.SettingsToolStripMenuItem, Me.ColorSettingsToolStripMenuItem, Me.HolidaysToolStripMenuItem, Me.RegisterToolStripMenuItem, Me.HelpToolStripMenuItem})
+        Me.frmMainFormMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.SettingsToolStripMenuItem, Me.ColorSettingsToolStripMenuItem, Me.HolidaysToolStripMenuItem, Me.mnuPrintSummary, Me.RegisterToolStripMenuItem, Me.HelpToolStripMenuItem})
         Me.frmMainFormMenu.Location = New System.Drawing.Point(0, 0)
         Me.frmMainFormMenu.Name = "frmMainFormMenu"
         Me.frmMainFormMenu.Size = New System.Drawing.Size(1621, 28)
@@ -503,6 +504,13 @@ Partial Class MainForm
         Me.mnuManageHolidays.Text = "Manage"
         Me.mnuManageHolidays.ToolTipText = "This selection is for managing your holidays. " & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "You need to enter hol" &
     "idays for each year that" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "will be calculated for the calendar results."
+        '
+        'mnuPrintSummary
+        '
+        Me.mnuPrintSummary.Font = New System.Drawing.Font("Segoe UI", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuPrintSummary.Name = "mnuPrintSummary"
+        Me.mnuPrintSummary.Size = New System.Drawing.Size(113, 24)
+        Me.mnuPrintSummary.Text = "Print Summary"
         '
         'RegisterToolStripMenuItem
         '
@@ -1036,6 +1044,7 @@ Partial Class MainForm
     Friend WithEvents EnterRegistrationCodeToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents HelpToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents AboutToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents mnuPrintSummary As ToolStripMenuItem
     Friend WithEvents grpSummary As GroupBox
     Friend WithEvents tlpSummary As TableLayoutPanel
     Friend WithEvents lblModeCaption As Label

@@ -68,7 +68,7 @@ Public Class MainForm
             If ov IsNot Nothing Then Controls.Remove(ov) : ov.Dispose()
             ' These names match the items EnableLicenseOnlyMode disables, and the two lists must
             ' stay in step.
-            Dim toDisable = New String() {"mnuSaveAsDefaults", "CalendarDaysColorToolStripMenuItem", "CourtDaysColorToolStripMenuItem", "mnuManageHolidays"}
+            Dim toDisable = New String() {"mnuSaveAsDefaults", "CalendarDaysColorToolStripMenuItem", "CourtDaysColorToolStripMenuItem", "mnuManageHolidays", "mnuPrintSummary"}
             For Each name As String In toDisable
                 Dim it = FindMenuItemByName(frmMainFormMenu, name)
                 If it IsNot Nothing Then it.Enabled = True
@@ -102,6 +102,7 @@ Public Class MainForm
         disableByName("CalendarDaysColorToolStripMenuItem")
         disableByName("CourtDaysColorToolStripMenuItem")
         disableByName("mnuManageHolidays")
+        disableByName("mnuPrintSummary")
         If MainMenuStrip IsNot Nothing Then
             ' The loop variable is typed ToolStripMenuItem, so every top-level menu item must be
             ' one, or the cast throws.
@@ -534,6 +535,7 @@ Public Class MainForm
         docSummary.OriginAtMargins = True
         docSummary.DefaultPageSettings.Margins = New Printing.Margins(40, 40, 40, 40)
         docSummary.DefaultPageSettings.Landscape = True
+        SummaryPrint.WireSummaryPrint(docSummary, Function() _summary, Date.Today, CurrentPolicy())
         ThemeHelper.ApplyThemeAllOpenForms()
         ' Set just before the first render; every handler guarded by _ready was inert up to here.
         _ready = True
@@ -756,6 +758,7 @@ Public Class MainForm
         ' UpdateSummaryPanel then sets the start view's HighlightedDates and CountedIndexMap
         ' again, and its values are the ones that stay.
         UpdateSummaryPanel(baseDate, finalDate, useCourtDays, stats)
+        _summary = SummaryBuilder.BuildSummary(baseDate, _cal, policy, 6)
         Dim baseMode As String = If(DateContext.Mode = DateContext.BaseDateMode.Today, "Today", "Custom")
         Dim calDayType As String = If(useCourtDays, "Court Days", "Calendar Days")
         stsInfo.Text = $" ({baseMode}) {baseDate:MM/dd/yyyy dddd} → {If(dir > 0, "+", "")}{i} {mode} ({calDayType}) = {finalDate:MM/dd/yyyy dddd} (Rolled: {If(wasRolled, "Yes", "No")})"
@@ -1024,6 +1027,11 @@ Public Class MainForm
             nudValue.ValueChanged, rdoCalendarDays.CheckedChanged, rdoCourtDays.CheckedChanged, rdoForward.CheckedChanged, rdoBackward.CheckedChanged, rdoNone.CheckedChanged,
             rdoDirForward.CheckedChanged, rdoDirBackward.CheckedChanged, rdoUseToday.CheckedChanged, rdoUseCustom.CheckedChanged, chkIncludeStart.CheckedChanged
         If _ready Then _dirty = True
+    End Sub
+    Private Sub mnuPrintSummary_Click(sender As Object, e As EventArgs) Handles mnuPrintSummary.Click
+        Using pv As New PrintPreviewDialog With {.Document = docSummary, .Width = 1200, .Height = 800}
+            pv.ShowDialog(Me)
+        End Using
     End Sub
     Private Sub btnPrevious_Click(sender As Object, e As EventArgs) Handles btnPrevious.Click
         ' Only the result view navigates; the start view stays on the base date's month.

@@ -28,6 +28,7 @@ Public Class LicenceTests
             Assert.True(f.RegisterToolStripMenuItem.Enabled)
             Assert.True(f.EnterRegistrationCodeToolStripMenuItem.Enabled)
             Assert.False(f.mnuManageHolidays.Enabled)
+            Assert.False(f.mnuPrintSummary.Enabled)
             Assert.Contains("License has expired", f.Text)
         End Using
         ' The lock keeps the demo ended once its file is gone.

@@ -1,3 +1,5 @@
+Imports System.Drawing.Printing
+
 ''' <summary>
 ''' Jobs of the main window, through the real MainForm under Xvfb.
 ''' </summary>
@@ -42,6 +44,25 @@ Public Class MainFormTests
         Assert.True(f.IsDisposed)
         Using g = ShowMainForm()
             Assert.True(g.rdoWeeks.Checked)
+        End Using
+    End Sub
+
+    <Fact>
+    Sub PrintSummaryPreviewsAndDrawsOnePage()
+        Using f = OpenMainForm()
+            Dim pages = 0
+            AddHandler f.docSummary.PrintPage, Sub(s, e) pages += 1
+            Dim seen = AnswerDialogs(Sub() f.mnuPrintSummary.PerformClick(), AddressOf ClosePreview)
+            Assert.Single(seen)
+            Assert.Equal(1, pages)
+
+            f.docSummary.PrintController = New PreviewPrintController()
+            f.docSummary.Print()
+            Dim page = CType(f.docSummary.PrintController, PreviewPrintController).GetPreviewPageInfo().Single()
+            Using bmp As New Bitmap(page.Image)
+                Dim inked = Enumerable.Range(0, bmp.Width \ 4).Any(Function(x) Enumerable.Range(0, bmp.Height \ 4).Any(Function(y) bmp.GetPixel(x * 4, y * 4).GetBrightness() < 0.5))
+                Assert.True(inked)
+            End Using
         End Using
     End Sub
 End Class
