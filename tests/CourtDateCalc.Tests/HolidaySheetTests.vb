@@ -3,6 +3,48 @@
 ''' </summary>
 Public Class HolidaySheetTests
     <Fact>
+    Sub ImportExportAndVerifyWorkThroughTheUtilitiesMenu()
+        Dim json = TempFile("holidays.json")
+        Dim store = UseHolidays(json)
+        Dim csv = TempFile("import.csv")
+        File.WriteAllLines(csv, {"Year,Date,Name",
+                                 "2025,07/04/2025,Independence Day",
+                                 "2025-12-25,Christmas Day",
+                                 "2025,13/45/2025,Bad Date",
+                                 "2025-12-25,christmas day",
+                                 "2025-07-04,Fourth of July"})
+        Using sheet As New FrmHolidaySheet(store)
+            sheet.Show()
+            Pump()
+            Dim seen = AnswerDialogs(Sub() sheet.mnuImportHolidays.PerformClick(), ChooseFile(csv), Answer(DialogResult.OK))
+            Assert.Contains("Imported 3 row(s).", seen(1))
+            Assert.Contains("2025: +3", seen(1))
+            Assert.Contains("Skipped duplicates: 1", seen(1))
+            Assert.Contains("Skipped bad date: 1", seen(1))
+            Assert.Equal({"2025-07-04", "2025-07-04", "2025-12-25"}, New HolidayStore(json).GetEntriesForYear(2025).Select(Function(h) h.date))
+
+            sheet.nudYear.Value = 2025
+            Dim yearCsv = TempFile("year.csv")
+            AnswerDialogs(Sub() sheet.mnuExportCurrentYearHolidays.PerformClick(), ChooseFile(yearCsv), Answer(DialogResult.OK))
+            Dim lines = File.ReadAllLines(yearCsv)
+            Assert.Equal("Year,Date,Name", lines(0))
+            Assert.Contains("2025,12/25/2025,""Christmas Day""", lines)
+            Assert.Equal(4, lines.Length)
+
+            Dim allCsv = TempFile("all.csv")
+            AnswerDialogs(Sub() sheet.mnuExportAllYearsHolidays.PerformClick(), ChooseFile(allCsv), Answer(DialogResult.OK))
+            lines = File.ReadAllLines(allCsv)
+            ' One row per date, with the names of a date joined.
+            Assert.Equal(3, lines.Length)
+            Assert.Contains(lines, Function(l) l.StartsWith("2025,07/04/2025,") AndAlso l.Contains(" / "))
+
+            seen = AnswerDialogs(Sub() sheet.mnuVerifyHolidays.PerformClick(), Answer(DialogResult.OK))
+            Assert.Contains("Found 1 duplicate date(s)", seen.Single())
+            Assert.Contains("07-04-2025 — 2 entries", seen.Single())
+        End Using
+    End Sub
+
+    <Fact>
     Sub GridRefusesABadDateAndTintsABadRow()
         Dim json = TempFile("holidays.json")
         Dim store = UseHolidays(json, ($"{Date.Today.Year}-03-17", "Founders Day"), ($"{Date.Today.Year}-05-01", "Spring Day"))

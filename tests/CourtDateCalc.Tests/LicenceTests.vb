@@ -74,4 +74,48 @@ Public Class LicenceTests
             Assert.Contains("Demo: 30 day(s) remaining", f.Text)
         End Using
     End Sub
+
+    <Fact>
+    Sub LicenceRequestNeedsNameAndEmailAndIsWrittenToTheDesktop()
+        Dim desktop = Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)
+        Directory.CreateDirectory(desktop)
+        For Each old In Directory.GetFiles(desktop, "Registration submitted by Ann Lee*")
+            File.Delete(old)
+        Next
+        Using center As New frmLicenseCenter()
+            center.Show()
+            Pump()
+            Assert.Equal(Fingerprint.GetMachineId(), center.txtMachineID.Text)
+            center.tabMain.SelectedTab = center.tabRequest
+            center.txtName.Text = "Ann Lee"
+            Dim seen = AnswerDialogs(Sub() center.btnGenerateRequest.PerformClick(), Answer(DialogResult.OK))
+            Assert.StartsWith("Missing info|", seen.Single())
+            Assert.Empty(Directory.GetFiles(desktop, "Registration submitted by Ann Lee*"))
+
+            center.txtEmail.Text = "ann@example.org"
+            seen = AnswerDialogs(Sub() center.btnGenerateRequest.PerformClick(), Answer(DialogResult.OK))
+            Assert.StartsWith("Request Created|", seen.Single())
+            Dim request = JsonConvert.DeserializeObject(Of Dictionary(Of String, String))(File.ReadAllText(Directory.GetFiles(desktop, "Registration submitted by Ann Lee*").Single()))
+            Assert.Equal(TrialBrand.ProductName, request("Product"))
+            Assert.Equal($"{request("Product")} {request("Version")}", center.txtProduct.Text)
+            Assert.Equal(Fingerprint.GetMachineId(), request("MachineId"))
+            Assert.Equal("Ann Lee", request("HolderName"))
+            Assert.Equal("ann@example.org", request("HolderEmail"))
+        End Using
+    End Sub
+
+    <Fact>
+    Sub AboutShowsTheDemoAndCopiesItsDetails()
+        Using f = OpenMainForm()
+            Dim status As String = Nothing
+            AnswerDialogs(Sub() f.AboutToolStripMenuItem.PerformClick(),
+                          Sub(about)
+                              status = CType(about, frmAbout).lblLicense.Text
+                              CType(about, frmAbout).btnCopy.PerformClick()
+                              about.Close()
+                          End Sub)
+            Assert.StartsWith("Demo: 30 day(s) remaining — Ends ", status)
+            Assert.Contains("Version: " & Application.ProductVersion, Clipboard.GetText())
+        End Using
+    End Sub
 End Class
