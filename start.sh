@@ -7,7 +7,7 @@ cd "$(dirname "$0")"
 if [ -z "${DISPLAY:-}" ]; then
     export DISPLAY=:99
     if ! { [ -e /tmp/.X99-lock ] && kill -0 "$(tr -d ' ' < /tmp/.X99-lock)" 2>/dev/null; }; then
-        Xvfb :99 -screen 0 1920x1200x24 >/dev/null 2>&1 &
+        Xvfb :99 -screen 0 2560x1440x24 >/dev/null 2>&1 &
         sleep 2
     fi
 fi
