@@ -107,15 +107,17 @@ Public Class LicenceTests
     <Fact>
     Sub AboutShowsTheDemoAndCopiesItsDetails()
         Using f = OpenMainForm()
-            Dim status As String = Nothing
+            Dim status As String = Nothing, version As String = Nothing
             AnswerDialogs(Sub() f.AboutToolStripMenuItem.PerformClick(),
                           Sub(about)
                               status = CType(about, frmAbout).lblLicense.Text
+                              version = CType(about, frmAbout).lblVersion.Text
                               CType(about, frmAbout).btnCopy.PerformClick()
                               about.Close()
                           End Sub)
             Assert.StartsWith("Demo: 30 day(s) remaining — Ends ", status)
-            Assert.Contains("Version: " & Application.ProductVersion, Clipboard.GetText())
+            Assert.Equal("Version: 1.0.0", version)
+            Assert.Contains(version, Clipboard.GetText())
         End Using
     End Sub
 End Class

@@ -7,6 +7,7 @@ Imports System.Reflection
 ''' answers to the modal windows a job opens.
 ''' </summary>
 Module UiHelpers
+    Private _laterError As Exception
     Private ReadOnly CommonData As String = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData)
 
     ''' <summary>
@@ -112,6 +113,11 @@ Module UiHelpers
             t.Stop()
             t.Dispose()
         End Try
+        If _laterError IsNot Nothing Then
+            Dim ex = _laterError
+            _laterError = Nothing
+            Throw New InvalidOperationException("A step in a dialog failed.", ex)
+        End If
         Return seen
     End Function
 
@@ -174,7 +180,15 @@ Module UiHelpers
     ''' too.
     ''' </summary>
     Sub Later(f As Form, steps As Action)
-        f.BeginInvoke(steps)
+        f.BeginInvoke(Sub()
+                          Try
+                              steps()
+                          Catch ex As Exception
+                              ' Closing the window ends the job; AnswerDialogs reports the error.
+                              _laterError = ex
+                              f.Close()
+                          End Try
+                      End Sub)
     End Sub
 
     ''' <summary>
