@@ -64,6 +64,8 @@ Public Module TrialManager
 
         If LicenseHistoryStore.IsTrialLocked() Then
             status.Message = "The demo has ended: a license has been installed on this machine."
+            ' Installing the licence removed cache.db; without it the demo counts as ended now.
+            If Not readable AndAlso Not lockedEnd.HasValue Then status.EndLocal = nowUtc.ToLocalTime()
         ElseIf hasState AndAlso Not readable Then
             status.Message = "The demo has ended: its data on this machine is damaged."
         ElseIf clockBack Then

@@ -51,7 +51,9 @@ Public Class LicenceTests
     Sub InstalledLicenceEndsTheDemo()
         ResetDemo()
         LicenseHistoryStore.SetTrialLocked()
-        Assert.True(TrialManager.PeekTrialStatus(30).IsExpired)
+        Dim s = TrialManager.PeekTrialStatus(30)
+        Assert.True(s.IsExpired)
+        Assert.True(s.EndLocal <= Date.Now)
     End Sub
 
     <Fact>
