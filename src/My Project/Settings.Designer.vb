@@ -14,6 +14,16 @@ Namespace My
             End Get
         End Property
 
+        ''' <summary>
+        ''' Assigns each loaded value to itself before a save: Mono writes an empty value for every
+        ''' setting not assigned in the run. On .NET this changes nothing.
+        ''' </summary>
+        Private Sub MySettings_SettingsSaving(sender As Object, e As Global.System.ComponentModel.CancelEventArgs) Handles Me.SettingsSaving
+            For Each value As Global.System.Configuration.SettingsPropertyValue In Me.PropertyValues
+                value.PropertyValue = value.PropertyValue
+            Next
+        End Sub
+
         <Global.System.Configuration.UserScopedSettingAttribute(),
          Global.System.Configuration.DefaultSettingValueAttribute("0")>
         Public Property Pref_DayMode() As Integer

@@ -133,6 +133,25 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
+    Sub CourtDaysThemeAndBothDefaultColoursSurviveTheSaveOfTheDayMode()
+        Dim settings = Global.CourtDateCalc.My.MySettings.Default
+        ' No user settings yet, as at a first start.
+        For Each config In Directory.GetFiles(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "user.config", SearchOption.AllDirectories).Where(Function(p) p.Contains("CourtDateCalc.Tests"))
+            File.Delete(config)
+        Next
+        settings.Reload()
+        ResetDemo()
+        UseHolidays(StoragePaths.HolidaysJsonPath(), CoverToday())
+        Using f = ShowMainForm()
+            f.rdoCourtDays.Checked = True
+            Assert.Equal(Color.DarkRed.ToArgb(), f.BackColor.ToArgb())
+            settings.Reload()
+            Assert.Equal(Color.DarkRed.ToArgb(), settings.Pref_CourtDatesColor.ToArgb())
+            Assert.Equal(Color.SteelBlue.ToArgb(), settings.Pref_CalendarDatesColor.ToArgb())
+        End Using
+    End Sub
+
+    <Fact>
     Sub PrintSummaryPreviewsAndDrawsOnePage()
         Using f = OpenMainForm()
             Dim pages = 0
