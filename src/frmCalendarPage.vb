@@ -743,6 +743,7 @@ Partial Public Class frmCalendarPage
             '  draw the whole container (header + all TLPs) into one bitmap
             Using bmp As New Bitmap(pnlCanvas.Width, pnlCanvas.Height)
                 pnlCanvas.DrawToBitmap(bmp, New Rectangle(Point.Empty, pnlCanvas.Size))
+                DrawChildrenToBitmap(pnlCanvas, bmp)
                 ' FIT to printable area (no cropping), scaled down if it’s larger
                 Dim marginRect As Rectangle = e.MarginBounds
                 ' Example: 1060 x 810 margin bounds and a 1623 x 1013 bitmap give a scale of about
@@ -769,6 +770,20 @@ Partial Public Class frmCalendarPage
         End Try
         ' The whole canvas goes on a single page.
         e.HasMorePages = False
+    End Sub
+
+    ''' <summary>
+    ''' Draws each visible child of parent, and theirs, into bmp at its place inside pnlCanvas,
+    ''' bottom of the z-order first: Mono's DrawToBitmap paints a control but none of its children.
+    ''' On .NET this draws the same pixels again.
+    ''' </summary>
+    Private Sub DrawChildrenToBitmap(parent As Control, bmp As Bitmap)
+        For i = parent.Controls.Count - 1 To 0 Step -1
+            Dim c = parent.Controls(i)
+            If Not c.Visible Then Continue For
+            c.DrawToBitmap(bmp, New Rectangle(pnlCanvas.PointToClient(c.PointToScreen(Point.Empty)), c.Size))
+            DrawChildrenToBitmap(c, bmp)
+        Next
     End Sub
 
     Private Function BuildPdfFilename(isCourtDays As Boolean, anchor As Date) As String
