@@ -260,9 +260,18 @@ Public Class FrmHolidaySheet
         Dim selectedYear As Integer = CInt(nudYear.Value)
         ' For example, selecting 2025 gives "Convert(Year, 'System.Int32') = 2025".
         _view.RowFilter = $"Convert(Year, 'System.Int32') = {selectedYear}"
-        ' Date is a string column, so this is a text sort. It is chronological only because the
-        ' filter limits the view to one year and the dates are zero-padded MM/dd/yyyy.
-        _view.Sort = "Date ASC"
+        ' New rows take the selected year, so they stay in the filtered view. No Sort: the store
+        ' keeps each year in date order, and a Sort makes Mono rebuild the grid in mid-edit.
+        _table.Columns("Year").DefaultValue = selectedYear
+        AddBlankRow()
+    End Sub
+
+    ''' <summary>
+    ''' Keeps one blank row of the selected year in the view, where a new holiday is typed: the
+    ''' grid's own new row fails under Mono. Saves skip rows with neither date nor name.
+    ''' </summary>
+    Private Sub AddBlankRow()
+        If Not _view.Cast(Of DataRowView)().Any(Function(v) $"{v("Date")}{v("Name")}".Trim() = "") Then _table.Rows.Add(_table.NewRow())
     End Sub
 
     Private Function SaveYearFromTable(year As Integer) As Boolean
@@ -328,7 +337,7 @@ Public Class FrmHolidaySheet
                                         .OrderByDescending(Function(r) r.Index) _
                                         .ToList()
             For Each r In dataRows
-                dgv.Rows.RemoveAt(r.Index)
+                CType(r.DataBoundItem, DataRowView).Delete()
             Next
         Finally
             _loading = False
@@ -349,6 +358,8 @@ Public Class FrmHolidaySheet
         If SaveYearFromTable(y) Then
             ReloadAllYears()
             ApplyYearFilter()
+            ' Under Mono a rebind takes the keyboard from the grid.
+            dgv.Focus()
         End If
     End Sub
 
@@ -387,8 +398,10 @@ Public Class FrmHolidaySheet
 
         dgv.DataSource = _view
         dgv.ReadOnly = False
-        dgv.AllowUserToAddRows = True
-        dgv.AllowUserToDeleteRows = True
+        ' AddBlankRow's row stands for the grid's new row, and dgv_KeyDown alone deletes: Mono's
+        ' grid would delete again after it.
+        dgv.AllowUserToAddRows = False
+        dgv.AllowUserToDeleteRows = False
         dgv.RowHeadersVisible = True
         dgv.SelectionMode = DataGridViewSelectionMode.FullRowSelect
         dgv.MultiSelect = True
@@ -557,6 +570,7 @@ Public Class FrmHolidaySheet
         BeginInvoke(New MethodInvoker(Sub()
                                           ' do NOT full rebind; persist without touching the grid
                                           SaveCurrentYear(rebind:=False)
+                                          AddBlankRow()
                                       End Sub))
     End Sub
 

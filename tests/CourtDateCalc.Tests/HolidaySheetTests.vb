@@ -69,4 +69,46 @@ Public Class HolidaySheetTests
             Assert.Equal(Color.White, grid.Rows(0).DefaultCellStyle.BackColor)
         End Using
     End Sub
+
+    ''' <summary>
+    ''' Types text into the cell's editing box and leaves the cell with a key, through the grid's
+    ''' own key processing, as when the box has the keyboard.
+    ''' </summary>
+    Private Shared Sub TypeCell(grid As DataGridView, row As Integer, column As String, text As String, leave As Keys)
+        grid.CurrentCell = grid.Rows(row).Cells(column)
+        grid.BeginEdit(True)
+        grid.EditingControl.Text = text
+        GetType(DataGridView).GetMethod("ProcessDialogKey", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {leave})
+        Pump()
+    End Sub
+
+    <Fact>
+    Sub TypedHolidayIsSavedAndTheDeleteKeyRemovesTheSelectedRow()
+        Dim y = Date.Today.Year
+        Dim json = TempFile("holidays.json")
+        ' From an empty year, and from a year where the new date falls between two others.
+        Dim around = {($"{y}-03-17", "Founders Day"), ($"{y}-12-25", "Christmas")}
+        For Each start In {Array.Empty(Of (DateText As String, Name As String))(), around}
+            Using sheet As New FrmHolidaySheet(UseHolidays(json, start))
+                sheet.Show()
+                Pump()
+                Dim grid = sheet.dgv
+                Dim saved = Function() New HolidayStore(json).GetEntriesForYear(y).Select(Function(h) h.name).ToList()
+                Dim shown = Function() grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) $"{r.Cells("HolidayName").Value}").Where(Function(n) n <> "").OrderBy(Function(n) n).ToList()
+                Dim last = grid.Rows.Count - 1
+                TypeCell(grid, last, "Date", $"07/04/{y}", Keys.Tab)
+                TypeCell(grid, last, "HolidayName", "Independence Day", Keys.Enter)
+                Assert.Equal(start.Select(Function(h) h.Item2).Append("Independence Day").OrderBy(Function(n) n), shown())
+                Assert.Equal(shown(), saved().OrderBy(Function(n) n))
+
+                grid.CurrentCell = grid.Rows(0).Cells("HolidayName")
+                Dim first = $"{grid.CurrentCell.Value}"
+                Dim seen = AnswerDialogs(Sub() GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {New KeyEventArgs(Keys.Delete)}), Answer(DialogResult.OK))
+                Assert.Equal("Delete|Delete 1 selected holiday(s)?", seen.Single())
+                Assert.DoesNotContain(first, saved())
+                Assert.Equal(shown(), saved().OrderBy(Function(n) n))
+                Assert.Equal(start.Length, saved().Count)
+            End Using
+        Next
+    End Sub
 End Class
