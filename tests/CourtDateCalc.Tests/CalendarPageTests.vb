@@ -57,13 +57,8 @@ Public Class CalendarPageTests
             page.ShowFor(New Date(2025, 3, 3), New BusinessCalendar(Function(y) Nothing), RollPolicy.Forward, New Date(2025, 3, 24))
             page.Show()
             Pump()
-            Dim doc = PrivateField(Of PrintDocument)(page, "_doc")
-            doc.PrintController = New PreviewPrintController()
-            doc.Print()
-            Using bmp As New Bitmap(CType(doc.PrintController, PreviewPrintController).GetPreviewPageInfo().Single().Image)
-                ' Weekend cells are dark grey and the lower section headers black.
-                Assert.True(Enumerable.Range(0, bmp.Width \ 4).Any(Function(x) Enumerable.Range(0, bmp.Height \ 4).Any(Function(y) bmp.GetPixel(x * 4, y * 4).GetBrightness() < 0.3)))
-            End Using
+            ' Weekend cells are dark grey and the lower section headers black.
+            Assert.True(PrintedPageHasInk(PrivateField(Of PrintDocument)(page, "_doc"), 0.3))
         End Using
     End Sub
 End Class

@@ -1,5 +1,3 @@
-Imports System.Drawing.Printing
-
 ''' <summary>
 ''' Jobs of the main window, through the real MainForm under Xvfb.
 ''' </summary>
@@ -160,13 +158,7 @@ Public Class MainFormTests
             Assert.Single(seen)
             Assert.Equal(1, pages)
 
-            f.docSummary.PrintController = New PreviewPrintController()
-            f.docSummary.Print()
-            Dim page = CType(f.docSummary.PrintController, PreviewPrintController).GetPreviewPageInfo().Single()
-            Using bmp As New Bitmap(page.Image)
-                Dim inked = Enumerable.Range(0, bmp.Width \ 4).Any(Function(x) Enumerable.Range(0, bmp.Height \ 4).Any(Function(y) bmp.GetPixel(x * 4, y * 4).GetBrightness() < 0.5))
-                Assert.True(inked)
-            End Using
+            Assert.True(PrintedPageHasInk(f.docSummary, 0.5))
         End Using
     End Sub
 End Class

@@ -176,6 +176,18 @@ Module UiHelpers
     End Sub
 
     ''' <summary>
+    ''' Prints doc's single page through a PreviewPrintController and tells whether any pixel,
+    ''' sampled every 4, is darker than brightness.
+    ''' </summary>
+    Function PrintedPageHasInk(doc As Printing.PrintDocument, brightness As Single) As Boolean
+        doc.PrintController = New Printing.PreviewPrintController()
+        doc.Print()
+        Using bmp As New Bitmap(CType(doc.PrintController, Printing.PreviewPrintController).GetPreviewPageInfo().Single().Image)
+            Return Enumerable.Range(0, bmp.Width \ 4).Any(Function(x) Enumerable.Range(0, bmp.Height \ 4).Any(Function(y) bmp.GetPixel(x * 4, y * 4).GetBrightness() < brightness))
+        End Using
+    End Function
+
+    ''' <summary>
     ''' Runs a step after the current timer tick, so that the modal windows it opens are answered
     ''' too.
     ''' </summary>
