@@ -233,13 +233,6 @@ Public Class FrmHolidaySheet
     End Sub
 
     ''' <summary>
-    ''' Prefills Year with the selected year so the new row matches the view's RowFilter and stays
-    ''' visible once committed.
-    ''' </summary>
-    Private Sub dgv_DefaultValuesNeeded(sender As Object, e As DataGridViewRowEventArgs) Handles dgv.DefaultValuesNeeded
-        e.Row.Cells("Year").Value = CInt(nudYear.Value)
-    End Sub
-    ''' <summary>
     ''' The schema must match the one built in ReloadAllYears, which replaces this table and view.
     ''' Date is text so the grid keeps whatever is typed until it is validated.
     ''' </summary>
