@@ -880,12 +880,22 @@ Public Class FrmHolidaySheet
     End Sub
 
     Private Sub mnuImportHolidays_Click(sender As Object, e As EventArgs) Handles mnuImportHolidays.Click
+        ' The import reloads the grid from the store, so the grid's rows are saved first.
+        If Not SaveCurrentYear(rebind:=False) Then
+            MessageBox.Show(Me, $"Year {nudYear.Value}: invalid row found. Fix before importing.", "Validation", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            Exit Sub
+        End If
         Using ofd As New OpenFileDialog()
             ofd.Filter = "CSV Files (*.csv)|*.csv|All Files (*.*)|*.*"
             If ofd.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
 
             ' Import using the combined (year-less) logic
-            ImportCsvAllYears(ofd.FileName)
+            Try
+                ImportCsvAllYears(ofd.FileName)
+            Catch ex As Exception
+                MessageBox.Show(Me, "Import failed: " & ex.Message, "CSV Import", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Exit Sub
+            End Try
 
             ' The importer already calls ApplyYearFilter.
             ' Just make sure we also commit this and re-bind:
@@ -897,11 +907,13 @@ Public Class FrmHolidaySheet
     End Sub
 
     Private Sub mnuExportCurrentYearHolidays_Click(sender As Object, e As EventArgs) Handles mnuExportCurrentYearHolidays.Click
-        ' Be sure store & grid are in sync
+        ' Be sure store & grid are in sync: the grid's rows are saved before the store is read back
+        If Not SaveCurrentYear(rebind:=True) Then ' persist the selected year
+            MessageBox.Show(Me, $"Year {nudYear.Value}: invalid row found. Fix before exporting.", "Validation", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            Exit Sub
+        End If
         ReloadAllYears()
         ApplyYearFilter()
-
-        If Not SaveCurrentYear(rebind:=True) Then Exit Sub ' persist the selected year
 
         Using sfd As New SaveFileDialog() With {
         .Filter = "CSV Files (*.csv)|*.csv",

@@ -37,11 +37,16 @@ Public Class HolidayStore
     ''' </summary>
     Private _coverageMinYear As Integer = 0
     Private _coverageMaxYear As Integer = 0
+    ''' <summary>
+    ''' Set when the file is there but could not be opened or read (locked, no access); Save then
+    ''' leaves the file as it is, so its years are not lost.
+    ''' </summary>
+    Private _loadFailed As Boolean = False
 
     Public Sub New(path As String)
         _path = path
-        ' A missing or unreadable file gives an empty store, and the next Save overwrites that
-        ' file.
+        ' A missing or corrupt file gives an empty store, and the next Save overwrites that file. A
+        ' file that could not be opened or read gives an empty store that Save keeps in memory only.
         Load()
     End Sub
 
@@ -139,7 +144,8 @@ Public Class HolidayStore
             Else
                 _db = New HolidayDatabase() With {.years = New Dictionary(Of Integer, List(Of HolidayEntry))()}
             End If
-        Catch
+        Catch ex As Exception
+            _loadFailed = TypeOf ex Is IOException OrElse TypeOf ex Is UnauthorizedAccessException
             _db = New HolidayDatabase() With {.years = New Dictionary(Of Integer, List(Of HolidayEntry))()}
         End Try
 
@@ -149,12 +155,14 @@ Public Class HolidayStore
     End Sub
 
     Public Sub Save()
-        Directory.CreateDirectory(Path.GetDirectoryName(_path))
-        ' File.Create truncates an existing file, so this write replaces the whole store.
-        Using fs As FileStream = File.Create(_path)
-            Dim ser As New DataContractJsonSerializer(GetType(HolidayDatabase))
-            ser.WriteObject(fs, _db)
-        End Using
+        If Not _loadFailed Then
+            Directory.CreateDirectory(Path.GetDirectoryName(_path))
+            ' File.Create truncates an existing file, so this write replaces the whole store.
+            Using fs As FileStream = File.Create(_path)
+                Dim ser As New DataContractJsonSerializer(GetType(HolidayDatabase))
+                ser.WriteObject(fs, _db)
+            End Using
+        End If
         PruneEmptyOrInvalidYears()
         RebuildNamesIndex()
     End Sub

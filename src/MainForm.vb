@@ -462,15 +462,15 @@ Public Class MainForm
         CalViewStart.GetHolidayNames = AddressOf _store.GetHolidayNamesForDate
         CalViewEnd.HighlightMode = HighlightStyle.CellTint
         CalViewEnd.GetHolidayNames = AddressOf _store.GetHolidayNamesForDate
+        If My.MySettings.Default.UpgradeRequired Then
+            ' Upgrade brings forward settings saved by an earlier install, HasSavedPrefs among
+            ' them, and then the flag is cleared and saved.
+            My.MySettings.Default.Upgrade()
+            My.MySettings.Default.UpgradeRequired = False
+            My.MySettings.Default.Save()
+        End If
         ' Saved preferences apply only after "Save as defaults" has been used once.
         If My.MySettings.Default.HasSavedPrefs Then
-            If My.MySettings.Default.UpgradeRequired Then
-                ' Upgrade brings forward settings saved by an earlier install, and then the flag
-                ' is cleared and saved.
-                My.MySettings.Default.Upgrade()
-                My.MySettings.Default.UpgradeRequired = False
-                My.MySettings.Default.Save()
-            End If
             Dim unitCode As Integer = My.MySettings.Default.Pref_DefaultUnits
             ' Codes 0–3 must match the ones written in mnuSaveAsDefaults_Click; unknown codes fall
             ' back to Days.
@@ -498,9 +498,9 @@ Public Class MainForm
             End Select
             Select Case My.MySettings.Default.Pref_UseToday
                 Case 0 : rdoUseToday.Checked = True
-                ' The picker is enabled here because the rdoUseCustom handler returns early while
-                ' _ready is False.
-                Case 1 : rdoUseCustom.Checked = True : dtpBaseDate.Enabled = True
+                ' The picker is enabled and DateContext set here because the rdoUseCustom handler
+                ' returns early while _ready is False.
+                Case 1 : rdoUseCustom.Checked = True : dtpBaseDate.Enabled = True : DateContext.Mode = DateContext.BaseDateMode.Custom
                 Case Else : rdoUseToday.Checked = True
             End Select
 

@@ -532,6 +532,8 @@ Partial Public Class frmCalendarPage
 
         Dim rowH = RowHeightFromDays60()
         tlp.SuspendLayout()
+        ' The rows of the last render are disposed, as PopulateDays60 does with its cells.
+        For Each old In tlp.Controls.Cast(Of Control)().ToList() : old.Dispose() : Next
         tlp.Controls.Clear()
         tlp.RowStyles.Clear()
 
@@ -840,6 +842,7 @@ Partial Public Class frmCalendarPage
                 Exit Sub
             End If
 
+            Dim oldCtl = doc.PrintController
             Try
                 ' custom dpi settings
                 _isPdfExport = True
@@ -851,7 +854,6 @@ Partial Public Class frmCalendarPage
                 If best IsNot Nothing Then doc.DefaultPageSettings.PrinterResolution = best
 
                 ' ensure the real physical page, not preview
-                Dim oldCtl = doc.PrintController
                 doc.PrintController = New StandardPrintController()
 
                 ' print silently to the Save-As path (no dialog)
@@ -872,7 +874,6 @@ Partial Public Class frmCalendarPage
                 Catch
                 End Try
 
-                Dim oldCtl = doc.PrintController
                 doc.PrintController = New StandardPrintController()
                 If oldCtl IsNot Nothing Then doc.PrintController = oldCtl
 

@@ -111,4 +111,32 @@ Public Class HolidaySheetTests
             End Using
         Next
     End Sub
+
+    <Fact>
+    Sub ExportAndImportKeepRowsNotYetSavedAndReportACsvThatCannotBeRead()
+        Dim y = Date.Today.Year
+        Dim json = TempFile("holidays.json")
+        Using sheet As New FrmHolidaySheet(UseHolidays(json, ($"{y}-03-17", "Founders Day")))
+            sheet.Show()
+            Pump()
+            Dim grid = sheet.dgv
+            ' A date with no name yet keeps the holiday typed after it from being saved.
+            TypeCell(grid, 1, "Date", $"07/04/{y}", Keys.Enter)
+            TypeCell(grid, 2, "Date", $"12/25/{y}", Keys.Tab)
+            TypeCell(grid, 2, "HolidayName", "Christmas", Keys.Enter)
+            For Each item In {sheet.mnuExportCurrentYearHolidays, sheet.mnuImportHolidays}
+                Assert.StartsWith("Validation|", AnswerDialogs(Sub() item.PerformClick()).Single())
+            Next
+            TypeCell(grid, 1, "HolidayName", "Independence Day", Keys.Enter)
+            Assert.Equal(3, New HolidayStore(json).GetEntriesForYear(y).Count)
+
+            Dim csv = TempFile("locked.csv")
+            File.WriteAllLines(csv, {"Year,Date,Name", $"{y},11/26/{y},Thanksgiving"})
+            Using lock As New FileStream(csv, FileMode.Open, FileAccess.Read, FileShare.None)
+                Dim seen = AnswerDialogs(Sub() sheet.mnuImportHolidays.PerformClick(), ChooseFile(csv), Answer(DialogResult.OK))
+                Assert.StartsWith("CSV Import|Import failed: ", seen(1))
+            End Using
+            Assert.Equal(3, New HolidayStore(json).GetEntriesForYear(y).Count)
+        End Using
+    End Sub
 End Class

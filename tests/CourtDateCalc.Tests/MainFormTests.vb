@@ -113,11 +113,15 @@ Public Class MainFormTests
         Assert.True(f.IsDisposed)
         f = ShowMainForm()
         f.rdoWeeks.Checked = True
+        f.rdoUseCustom.Checked = True
         Dim seen = AnswerDialogs(Sub() f.btnClose.PerformClick(), Answer(DialogResult.Yes))
         Assert.Contains("You have modified your calendar date settings", seen.Single())
         Assert.True(f.IsDisposed)
         Using g = ShowMainForm()
             Assert.True(g.rdoWeeks.Checked)
+            ' The saved date policy counts from the date picked.
+            g.dtpBaseDate.Value = New Date(2025, 3, 3)
+            Assert.Equal("Monday, March 3, 2025", g.lblStartValue.Text)
         End Using
     End Sub
 

@@ -72,7 +72,8 @@ Public Class RulesTests
     <Fact>
     Sub StorePrunesUnreadableYearsAndACorruptFileGivesAnEmptyStore()
         Dim path = TempFile("holidays.json")
-        File.WriteAllText(path, "{""years"":[{""Key"":2025,""Value"":[{""date"":""2025-13-01"",""name"":""Bad""}]},{""Key"":2027,""Value"":[{""date"":""2027-01-01"",""name"":""New Year""}]}]}")
+        Dim json = "{""years"":[{""Key"":2025,""Value"":[{""date"":""2025-13-01"",""name"":""Bad""}]},{""Key"":2027,""Value"":[{""date"":""2027-01-01"",""name"":""New Year""}]}]}"
+        File.WriteAllText(path, json)
         Dim store As New HolidayStore(path)
         Assert.Equal({2027}, store.GetAllYears())
         Assert.Equal((2027, 2027), (store.MinYear, store.MaxYear))
@@ -80,6 +81,13 @@ Public Class RulesTests
         store = New HolidayStore(path)
         Assert.Empty(store.GetAllYears())
         Assert.Equal(0, store.MinYear)
+        ' A file another program held open at the start is not written over.
+        File.WriteAllText(path, json)
+        Using lock As New FileStream(path, FileMode.Open, FileAccess.Read, FileShare.None)
+            store = New HolidayStore(path)
+        End Using
+        store.ReplaceYear(2026, {New HolidayEntry With {.date = "2026-12-25", .name = "Christmas"}})
+        Assert.Equal({2027}, New HolidayStore(path).GetAllYears())
     End Sub
 
     <Fact>
