@@ -908,7 +908,7 @@ Public Class FrmHolidaySheet
 
     Private Sub mnuExportCurrentYearHolidays_Click(sender As Object, e As EventArgs) Handles mnuExportCurrentYearHolidays.Click
         ' Be sure store & grid are in sync: the grid's rows are saved before the store is read back
-        If Not SaveCurrentYear(rebind:=True) Then ' persist the selected year
+        If Not SaveCurrentYear(rebind:=False) Then ' persist the selected year
             MessageBox.Show(Me, $"Year {nudYear.Value}: invalid row found. Fix before exporting.", "Validation", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Exit Sub
         End If
