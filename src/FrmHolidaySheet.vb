@@ -879,12 +879,19 @@ Public Class FrmHolidaySheet
         ApplyYearFilter()
     End Sub
 
+    ''' <summary>
+    ''' Saves the selected year from the grid before a utility reloads the grid from the store. An
+    ''' invalid row stops the utility with a message, so the rows typed since the last save stay.
+    ''' </summary>
+    Private Function SaveGridBefore(action As String) As Boolean
+        If SaveCurrentYear(rebind:=False) Then Return True
+        MessageBox.Show(Me, $"Year {nudYear.Value}: invalid row found. Fix before {action}.", "Validation", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+        Return False
+    End Function
+
     Private Sub mnuImportHolidays_Click(sender As Object, e As EventArgs) Handles mnuImportHolidays.Click
         ' The import reloads the grid from the store, so the grid's rows are saved first.
-        If Not SaveCurrentYear(rebind:=False) Then
-            MessageBox.Show(Me, $"Year {nudYear.Value}: invalid row found. Fix before importing.", "Validation", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-            Exit Sub
-        End If
+        If Not SaveGridBefore("importing") Then Exit Sub
         Using ofd As New OpenFileDialog()
             ofd.Filter = "CSV Files (*.csv)|*.csv|All Files (*.*)|*.*"
             If ofd.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
@@ -908,10 +915,7 @@ Public Class FrmHolidaySheet
 
     Private Sub mnuExportCurrentYearHolidays_Click(sender As Object, e As EventArgs) Handles mnuExportCurrentYearHolidays.Click
         ' Be sure store & grid are in sync: the grid's rows are saved before the store is read back
-        If Not SaveCurrentYear(rebind:=False) Then ' persist the selected year
-            MessageBox.Show(Me, $"Year {nudYear.Value}: invalid row found. Fix before exporting.", "Validation", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-            Exit Sub
-        End If
+        If Not SaveGridBefore("exporting") Then Exit Sub ' persist the selected year
         ReloadAllYears()
         ApplyYearFilter()
 
