@@ -69,7 +69,7 @@ Public Class HolidayStore
         Dim list As List(Of HolidayEntry) = Nothing
         If _db.years.TryGetValue(year, list) AndAlso list IsNot Nothing Then
             ' Return a shallow copy to prevent external mutation
-            Return list.Select(Function(e) New HolidayEntry With {.[date] = e.[date], .name = e.name}).ToList()
+            Return list.Select(Function(e) New HolidayEntry With {.date = e.date, .name = e.name}).ToList()
         End If
         Return New List(Of HolidayEntry)()
     End Function
@@ -102,7 +102,7 @@ Public Class HolidayStore
         For Each he In list
             Dim dt As Date
             ' Entries are not checked against the year key; the set holds each entry's own date.
-            If Date.TryParseExact(he.[date], "yyyy-MM-dd", Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dt) Then
+            If Date.TryParseExact(he.date, "yyyy-MM-dd", Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dt) Then
                 [set].Add(dt.Date)
             End If
         Next
@@ -176,22 +176,22 @@ Public Class HolidayStore
         For Each he In entries
             If he Is Nothing Then Continue For
             ' Skip empty names
-            If String.IsNullOrWhiteSpace(he.[name]) Then Continue For
+            If String.IsNullOrWhiteSpace(he.name) Then Continue For
 
             ' Validate & normalize date
             Dim d As Date
             ' The exact parse rejects forms like 2024-1-5 or a time part; several entries on one
             ' date are all kept.
-            If Date.TryParseExact(he.[date], "yyyy-MM-dd", Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, d) Then
+            If Date.TryParseExact(he.date, "yyyy-MM-dd", Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, d) Then
                 list.Add(New HolidayEntry With {
-                .[date] = d.ToString("yyyy-MM-dd"),
-                .name = he.[name]
+                .date = d.ToString("yyyy-MM-dd"),
+                .name = he.name
             })
             End If
         Next
 
         ' Sort by date asc (string of yyyy-MM-dd sorts properly)
-        list.Sort(Function(a, b) String.CompareOrdinal(a.[date], b.[date]))
+        list.Sort(Function(a, b) String.CompareOrdinal(a.date, b.date))
         Return list
     End Function
 
@@ -229,7 +229,7 @@ Public Class HolidayStore
             Dim yearHasAtLeastOneValid As Boolean = False
             For Each he In kv.Value
                 Dim d As Date
-                If Date.TryParseExact(he.[date], "yyyy-MM-dd", Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, d) Then
+                If Date.TryParseExact(he.date, "yyyy-MM-dd", Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, d) Then
                     yearHasAtLeastOneValid = True
                     Dim k = d.Date
                     Dim nameList As List(Of String) = Nothing
@@ -238,10 +238,10 @@ Public Class HolidayStore
                         _namesIndex(k) = nameList
                     End If
                     ' avoid duplicates (case-insensitive)
-                    If Not nameList.Any(Function(s) s.Equals(he.[name], StringComparison.OrdinalIgnoreCase)) Then
+                    If Not nameList.Any(Function(s) s.Equals(he.name, StringComparison.OrdinalIgnoreCase)) Then
                         ' The first spelling wins: New Year followed by NEW YEAR keeps only New
                         ' Year.
-                        nameList.Add(he.[name])
+                        nameList.Add(he.name)
                     End If
                 End If
             Next

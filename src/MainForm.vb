@@ -706,7 +706,7 @@ Public Class MainForm
         If Not EnsureHolidayCoverage(baseDate, finalDate) Then Return
 
         Dim stats As CalcStats = ComputeStats(baseDate, finalDate, useCourtDays, includeStart, dir)
-        Dim innerDates As New HashSet(Of Date)(stats.CountedDates.[Select](Function(d) d.Date))
+        Dim innerDates As New HashSet(Of Date)(stats.CountedDates.Select(Function(d) d.Date))
         Dim outlined As New HashSet(Of Date)(innerDates)
         ' The base date is shown as the start view's TargetDate, so it is taken out of the
         ' outlined set.
@@ -788,7 +788,7 @@ Public Class MainForm
         lstHolidays.EndUpdate()
         ' Every counted date, the base date included when counted, goes into the start view's
         ' highlight set here.
-        Dim innerDates As New HashSet(Of Date)(stats.CountedDates.[Select](Function(d) d.Date))
+        Dim innerDates As New HashSet(Of Date)(stats.CountedDates.Select(Function(d) d.Date))
         CalViewStart.HighlightedDates = innerDates
         CalViewStart.IsCourtDays = isCourtDays
         Dim indexMap As New Dictionary(Of Date, Integer)
@@ -915,10 +915,9 @@ Public Class MainForm
         Select Case mode
             Case UnitMode.Days
                 If CurrentDayMode() = DayCountMode.CourtDays Then
-                    ' Item1 is the raw target and Item2 the date after the policy is applied.
                     Dim triple = _cal.AddBusinessDaysDetailed(baseDate, i, False, CurrentPolicy())
-                    targetRaw = triple.Item1
-                    finalDate = triple.Item2
+                    targetRaw = triple.RawDate
+                    finalDate = triple.FinalDate
                 Else
                     targetRaw = baseDate.AddDays(i)
                     finalDate = If(_cal.IsBusinessDay(targetRaw) OrElse policy = RollPolicy.None, targetRaw, Roll(targetRaw, policy))
@@ -926,8 +925,8 @@ Public Class MainForm
             Case UnitMode.Weeks
                 If CurrentDayMode() = DayCountMode.CourtDays Then
                     Dim triple = _cal.AddBusinessDaysDetailed(baseDate, i * 5, False, CurrentPolicy())
-                    targetRaw = triple.Item1
-                    finalDate = triple.Item2
+                    targetRaw = triple.RawDate
+                    finalDate = triple.FinalDate
                 Else
                     targetRaw = baseDate.AddDays(i * 7)
                     finalDate = If(_cal.IsBusinessDay(targetRaw) OrElse policy = RollPolicy.None, targetRaw, Roll(targetRaw, policy))
