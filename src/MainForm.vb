@@ -506,7 +506,7 @@ Public Class MainForm
 
             ' grpRollPolicy follows the day mode, as the rdoCourtDays and rdoCalendarDays handlers
             ' also set it.
-            If My.MySettings.Default.Pref_DayMode = 1 Then
+            If My.MySettings.Default.Pref_DayMode = DayMode.Court Then
                 rdoCourtDays.Checked = True
                 grpRollPolicy.Enabled = False
             Else
@@ -838,10 +838,10 @@ Public Class MainForm
     Private Sub rdoCourtDays_CheckedChanged(sender As Object, e As EventArgs) Handles rdoCourtDays.CheckedChanged
         If Not _ready Then Return
         If rdoCourtDays.Checked Then
-            My.MySettings.Default.Pref_DayMode = 1
+            My.MySettings.Default.Pref_DayMode = DayMode.Court
             btnOpenCalendar.Text = "View Court Days"
         Else
-            My.MySettings.Default.Pref_DayMode = 0
+            My.MySettings.Default.Pref_DayMode = DayMode.Calendar
             btnOpenCalendar.Text = "View Calendar Days"
         End If
         ' Disabled in both branches; rdoCalendarDays_CheckedChanged sets it enabled again.
@@ -1008,7 +1008,7 @@ Public Class MainForm
         ' The codes written here are the ones read back in MainForm_Load.
         My.MySettings.Default.Pref_DefaultUnits = If(rdoDays.Checked, 0, If(rdoWeeks.Checked, 1, If(rdoMonths.Checked, 2, 3)))
         My.MySettings.Default.Pref_DefaultN = CInt(nudValue.Value)
-        My.MySettings.Default.Pref_DayMode = If(rdoCourtDays.Checked, 1, 0)
+        My.MySettings.Default.Pref_DayMode = If(rdoCourtDays.Checked, DayMode.Court, DayMode.Calendar)
         My.MySettings.Default.Pref_RollPolicy = If(rdoForward.Checked, 0, If(rdoBackward.Checked, 1, 2))
         ' 2 is written when neither direction is checked, and Load reads it as forward.
         My.MySettings.Default.Pref_CountDir = If(rdoDirForward.Checked, 0, If(rdoDirBackward.Checked, 1, 2))
@@ -1054,7 +1054,7 @@ Public Class MainForm
                 My.Settings.Save()
                 ' The theme is reapplied only when the edited color belongs to the current day
                 ' mode.
-                If My.Settings.Pref_DayMode = 0 Then
+                If My.Settings.Pref_DayMode = DayMode.Calendar Then
                     ThemeHelper.ApplyThemeAllOpenForms()
                 End If
             End If
@@ -1068,7 +1068,7 @@ Public Class MainForm
             If dlg.ShowDialog(Me) = DialogResult.OK Then
                 My.Settings.Pref_CourtDatesColor = dlg.Color
                 My.Settings.Save()
-                If My.Settings.Pref_DayMode = 1 Then
+                If My.Settings.Pref_DayMode = DayMode.Court Then
                     ThemeHelper.ApplyThemeAllOpenForms()
                 End If
             End If
