@@ -124,8 +124,8 @@ Public Class CalendarView
             For row = 0 To rows - 1
                 For col = 0 To dayCols - 1
                     Dim cell = New Rectangle(gridRect.Left + col * dayColW, gridRect.Top + row * rowH, dayColW, rowH)
-                    Dim dNum = gridStart.AddDays(row * 7 + col)
-                    Dim inMonth = (dNum.Month = DisplayMonth)
+                    Dim cellDate = gridStart.AddDays(row * 7 + col)
+                    Dim inMonth = (cellDate.Month = DisplayMonth)
 
                     ' Base cell & grid
                     Using br As New SolidBrush(GridBack)
@@ -133,13 +133,13 @@ Public Class CalendarView
                     End Using
 
                     ' Day type flags
-                    Dim isWeekend As Boolean = (dNum.DayOfWeek = DayOfWeek.Saturday OrElse dNum.DayOfWeek = DayOfWeek.Sunday)
-                    Dim isHoliday As Boolean = (Holidays IsNot Nothing AndAlso Holidays.Contains(dNum.Date))
+                    Dim isWeekend As Boolean = (cellDate.DayOfWeek = DayOfWeek.Saturday OrElse cellDate.DayOfWeek = DayOfWeek.Sunday)
+                    Dim isHoliday As Boolean = (Holidays IsNot Nothing AndAlso Holidays.Contains(cellDate.Date))
                     ' Date.MinValue means no target, and no cell is marked.
-                    Dim isTarget As Boolean = (TargetDate <> Date.MinValue AndAlso dNum.Date = TargetDate.Date)
+                    Dim isTarget As Boolean = (TargetDate <> Date.MinValue AndAlso cellDate.Date = TargetDate.Date)
 
                     ' Background highlight for counted days
-                    If HighlightedDates IsNot Nothing AndAlso HighlightedDates.Contains(dNum.Date) Then
+                    If HighlightedDates IsNot Nothing AndAlso HighlightedDates.Contains(cellDate.Date) Then
                         Using b = New SolidBrush(Color.FromArgb(64, 46, 204, 113))
                             g.FillRectangle(b, cell)
                         End Using
@@ -160,7 +160,7 @@ Public Class CalendarView
                     End If
 
                     ' Counted overlay
-                    If HighlightedDates IsNot Nothing AndAlso HighlightedDates.Contains(dNum.Date) Then
+                    If HighlightedDates IsNot Nothing AndAlso HighlightedDates.Contains(cellDate.Date) Then
                         ' Drawn after the weekend and holiday tint so the counted colour lies on
                         ' top of it.
                         Using b = New SolidBrush(CountedBack)
@@ -180,7 +180,7 @@ Public Class CalendarView
                             End Using
                         End If
                     End If
-                    TextRenderer.DrawText(g, dNum.Day.ToString(), DayFont, numRect, If(inMonth, InMonthDayColor, OutMonthDayColor), TextFormatFlags.VerticalCenter)
+                    TextRenderer.DrawText(g, cellDate.Day.ToString(), DayFont, numRect, If(inMonth, InMonthDayColor, OutMonthDayColor), TextFormatFlags.VerticalCenter)
 
                     ' Target fill + border
                     If isTarget Then
@@ -204,7 +204,7 @@ Public Class CalendarView
                     If GetHolidayNames IsNot Nothing Then
                         ' The delegate is called once per cell on every paint, 42 times in all,
                         ' including days outside the shown month.
-                        names = GetHolidayNames.Invoke(dNum.Date)
+                        names = GetHolidayNames.Invoke(cellDate.Date)
                     End If
 
                     ' A Nothing result counts as no names, and only the first two names are shown.

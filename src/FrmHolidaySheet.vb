@@ -701,7 +701,7 @@ Public Class FrmHolidaySheet
 
         Dim imported As Integer = 0
         Dim skippedDate As Integer = 0
-        Dim skippedOtherID As Integer = 0
+        Dim skippedInvalid As Integer = 0
         Dim skippedDupVsStore As Integer = 0
 
         For idx As Integer = 0 To lines.Length - 1
@@ -709,9 +709,9 @@ Public Class FrmHolidaySheet
             If String.IsNullOrWhiteSpace(rawLine) Then Continue For
 
             ' Skip header rows (very loose check)
-            Dim trimmedLower = rawLine.ToLowerInvariant()
+            Dim lowerLine = rawLine.ToLowerInvariant()
             ' Only the first line is tested as a possible header.
-            If idx = 0 AndAlso (trimmedLower.Contains("year") OrElse trimmedLower.Contains("date") OrElse trimmedLower.Contains("name")) Then
+            If idx = 0 AndAlso (lowerLine.Contains("year") OrElse lowerLine.Contains("date") OrElse lowerLine.Contains("name")) Then
                 ' Assume it's a header row, skip
                 Continue For
             End If
@@ -720,7 +720,7 @@ Public Class FrmHolidaySheet
             Dim parts = SplitCsvSmart(rawLine)
 
             If parts.Length < 2 Then
-                skippedOtherID += 1
+                skippedInvalid += 1
                 Continue For
             End If
 
@@ -747,7 +747,7 @@ Public Class FrmHolidaySheet
             End If
 
             If holidayName = "" Then
-                skippedOtherID += 1
+                skippedInvalid += 1
                 Continue For
             End If
 
@@ -815,7 +815,7 @@ Public Class FrmHolidaySheet
              adds &
             If(skippedDupVsStore > 0, $"Skipped duplicates: {skippedDupVsStore}{Environment.NewLine}", "") &
             If(skippedDate > 0, $"Skipped bad date: {skippedDate}{Environment.NewLine}", "") &
-            If(skippedOtherID > 0, $"Skipped invalid rows: {skippedOtherID}{Environment.NewLine}", ""),
+            If(skippedInvalid > 0, $"Skipped invalid rows: {skippedInvalid}{Environment.NewLine}", ""),
             "CSV Import", MessageBoxButtons.OK, MessageBoxIcon.Information)
     End Sub
 
@@ -1014,8 +1014,8 @@ Public Class FrmHolidaySheet
         ' Quotes are added only when the value contains a comma, a quote or a line break. For
         ' example `Day, Observed` becomes `"Day, Observed"`.
         Dim needsQuotes As Boolean = value.Contains(",") OrElse value.Contains("""") OrElse value.Contains(vbCr) OrElse value.Contains(vbLf)
-        Dim noQuotes = value.Replace("""", """""")
-        Return If(needsQuotes, """" & noQuotes & """", noQuotes)
+        Dim escaped = value.Replace("""", """""")
+        Return If(needsQuotes, """" & escaped & """", escaped)
     End Function
 
     ''' <summary>
