@@ -34,8 +34,8 @@ Partial Public Class frmCalendarPage
     Private _rightBack As Color = Color.Transparent
     Private _leftAlign As ContentAlignment = ContentAlignment.MiddleLeft
     Private _rightAlign As ContentAlignment = ContentAlignment.MiddleLeft
-    Private _leftPad As Padding = New Padding(6, 2, 6, 2)
-    Private _rightPad As Padding = New Padding(6, 2, 6, 2)
+    Private _leftPad As Padding = New Padding(CellPadH, CellPadV, CellPadH, CellPadV)
+    Private _rightPad As Padding = New Padding(CellPadH, CellPadV, CellPadH, CellPadV)
 
     ''' <summary>
     ''' Read once when the form is built, so later changes to this setting reach the section headers
@@ -86,7 +86,7 @@ Partial Public Class frmCalendarPage
     End Function
 
     Private Function AddCalendarDaysDir(baseDate As Date, n As Integer, includeStart As Boolean, dir As Integer) As Date
-        ' Mirrors your PopulateDaysBlock logic:
+        ' Mirrors the PopulateDaysBlock logic:
         ' - If includeStart = True, counting "includes" the start date, so we use (n-1) days.
         ' - If includeStart = False, counting "excludes" the start; we just move n days.
         Dim days As Integer = If(includeStart, Math.Max(0, n - 1), n)
@@ -140,7 +140,7 @@ Partial Public Class frmCalendarPage
         If strip IsNot Nothing Then strip.BackColor = back
         If caption IsNot Nothing Then
             caption.ForeColor = fore
-            caption.Text = text               ' ← set the ask text
+            caption.Text = text
             caption.TextAlign = ContentAlignment.MiddleCenter
         End If
     End Sub
@@ -227,8 +227,8 @@ Partial Public Class frmCalendarPage
 
         ' An all-zero padding or zero alignment means the template gave nothing usable, so the
         ' defaults are restored.
-        If _leftPad = New Padding() Then _leftPad = New Padding(6, 2, 6, 2)
-        If _rightPad = New Padding() Then _rightPad = New Padding(6, 2, 6, 2)
+        If _leftPad = New Padding() Then _leftPad = New Padding(CellPadH, CellPadV, CellPadH, CellPadV)
+        If _rightPad = New Padding() Then _rightPad = New Padding(CellPadH, CellPadV, CellPadH, CellPadV)
 
         If _leftAlign = 0 Then _leftAlign = ContentAlignment.MiddleLeft
         If _rightAlign = 0 Then _rightAlign = ContentAlignment.MiddleLeft
@@ -813,7 +813,7 @@ Partial Public Class frmCalendarPage
         btnPrintPdf.Visible = False
 
         ' Build filename from anchor date
-        Dim anchor As Date = If(_AnchorDate <> Date.MinValue, _AnchorDate, Date.Today)
+        Dim anchor As Date = If(AnchorDate <> Date.MinValue, AnchorDate, Date.Today)
         Dim pdfName As String = BuildPdfFilename(_isCourtDays, anchor)
 
         ' Make sure there is a PDF printer; otherwise, show PrintDialog once.
